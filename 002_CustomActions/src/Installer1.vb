@@ -762,13 +762,13 @@ Imports System.Runtime.InteropServices
                 Try
                     ' Find the target folder
                     Dim fileRelativeName As String = fileInfo.FullName.Substring(installRepairFolder.Length)
-                    Dim fileSource As String = fileRelativeName.Substring(0, fileRelativeName.IndexOf("\") + 1)
+                    Dim fileSource As String = fileRelativeName.Substring(0, fileRelativeName.IndexOf(IO.Path.DirectorySeparatorChar) + 1)
                     If fileSource.Contains(mkUserRecipesDirFragment) Then
                         targetFile = commonFilesTargetDir & targetFolder & fileInfo.Name
                     ElseIf fileSource.Contains(mkMaterialsDirFragment) Then
                         targetFile = commonFilesTargetDir & mkTargetMaterialFolderName & fileInfo.Name
                     ElseIf fileSource.Contains(mkTemplatesDirFragment) Then
-                        targetFile = commonFilesTargetDir & mkTargetTemplateFolderName + fileRelativeName.Substring(fileRelativeName.IndexOf("\"c) + 1)
+                        targetFile = commonFilesTargetDir & mkTargetTemplateFolderName + fileRelativeName.Substring(fileRelativeName.IndexOf(IO.Path.DirectorySeparatorChar) + 1)
                     ElseIf fileSource.Contains(mkCustomRecipeDirFragment) Then
                         If fileInfo.Name.EndsWith(".fitrp") OrElse fileInfo.Name.EndsWith(".fitra") Then
                             targetFile = commonFilesTargetDir & targetFolder & fileInfo.Name
@@ -838,9 +838,9 @@ Imports System.Runtime.InteropServices
                     ElseIf subFolderRelativeName.Contains(mkHelpDirFragment) Then
                         subFolderSource = targetDir & mkTargetHelpFolderName
                     ElseIf subFolderRelativeName.Contains(mkTemplatesDirFragment) Then
-                        Dim x As Integer = subFolderRelativeName.IndexOf("\"c)
+                        Dim x As Integer = subFolderRelativeName.IndexOf(IO.Path.DirectorySeparatorChar)
                         If x > 0 Then
-                            subFolderSource = commonFilesTargetDir & mkTargetTemplateFolderName & subFolderRelativeName.Substring(subFolderRelativeName.IndexOf("\"c) + 1)
+                            subFolderSource = commonFilesTargetDir & mkTargetTemplateFolderName & subFolderRelativeName.Substring(subFolderRelativeName.IndexOf(IO.Path.DirectorySeparatorChar) + 1)
                         Else
                             subFolderSource = commonFilesTargetDir & mkTargetTemplateFolderName
                         End If
