@@ -1,4 +1,4 @@
-Imports Elviria
+Imports Filmetrics
 
 Partial Public Class FormFIRemote
     Inherits Form

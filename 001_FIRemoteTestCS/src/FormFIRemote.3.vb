@@ -1,4 +1,4 @@
-Imports Elviria
+Imports Filmetrics
 
 Partial Public Class FormFIRemote
     Inherits System.Windows.Forms.Form
@@ -176,6 +176,8 @@ Partial Public Class FormFIRemote
     ''' both QueueUserWorkItem and Invoke.
     ''' </summary>
     Private Delegate Sub ShutDownSoftwareHandler(ByVal theArgs As Object)
+
+    Private Delegate Sub SystemMeasurementCompletedHandlerDelegate(ByVal systemGuid As Guid, ByVal theResults As FIRemote.FIMeasResultValuesOnly)
 
     Private Overloads Sub ShutDownSoftware(ByVal theArgs As Object)
         ' Reached from the thread pool, so Close must be marshalled to the thread that owns the

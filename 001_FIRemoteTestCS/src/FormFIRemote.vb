@@ -69,6 +69,75 @@ Partial Public Class FormFIRemote
         'This call is required by the Windows Form Designer.
         InitializeComponent()
 
+        ' Each control's event goes to its handler
+        AddHandler ButtonAcquireAndMeasure.Click, AddressOf ButtonAcquireAndMeasure_Click
+        AddHandler ButtonAcquireBackground.Click, AddressOf ButtonAcquireBackground_Click
+        AddHandler ButtonAcquireOnly.Click, AddressOf ButtonAcquireOnly_Click
+        AddHandler ButtonAcquireReference.Click, AddressOf ButtonAcquireReference_Click
+        AddHandler ButtonAcquireSample.Click, AddressOf ButtonAcquireSample_Click
+        AddHandler ButtonAcquire.Click, AddressOf ButtonAcquire_Click
+        AddHandler ButtonAnalyze.Click, AddressOf ButtonAnalyze_Click
+        AddHandler ButtonApplyStandardBackground.Click, AddressOf ButtonApplyStandardBackground_Click
+        AddHandler ButtonAquireReferenceT.Click, AddressOf ButtonAquireReferenceT_Click
+        AddHandler ButtonBaselineCommit.Click, AddressOf ButtonBaselineCommit_Click
+        AddHandler ButtonClearHistory.Click, AddressOf ButtonClearHistory_Click
+        AddHandler ButtonGetBaselineHardwareAdjustStatus.Click, AddressOf ButtonGetBaselineHardwareAdjustStatus_Click
+        AddHandler ButtonGetMaterialPath.Click, AddressOf ButtonGetMaterialPath_Click
+        AddHandler ButtonGetRecipePath.Click, AddressOf ButtonGetRecipePath_Click
+        AddHandler ButtonMeasTimingRefresh.Click, AddressOf ButtonMeasTimingRefresh_Click
+        AddHandler ButtonMeasure.Click, AddressOf ButtonMeasure_Click
+        AddHandler ButtonMonitorSetAutoSave.Click, AddressOf ButtonMonitorSetAutoSave_Click
+        AddHandler ButtonOpenSpectrum.Click, AddressOf ButtonOpenSpectrum_Click
+        AddHandler ButtonReadGenIO.Click, AddressOf ButtonReadGenIO_Click
+        AddHandler ButtonRecipeSetModeToSpectrumAnalysis.Click, AddressOf ButtonRecipeSetMode_Click
+        AddHandler ButtonRecipeSetModeToThickness.Click, AddressOf ButtonRecipeSetMode_Click
+        AddHandler ButtonRecover.Click, AddressOf ButtonRecover_Click
+        AddHandler ButtonRetrieveSpecFromBuffer.Click, AddressOf ButtonRetrieveSpecFromBuffer_Click
+        AddHandler ButtonSaveSpectrumToBuffer.Click, AddressOf ButtonSaveSpectrumToBuffer_Click
+        AddHandler ButtonSaveSpectrum.Click, AddressOf ButtonSaveSpectrum_Click
+        AddHandler ButtonSetAnalysisWavelengthRange.Click, AddressOf ButtonSetAnalysisWavelengthRange_Click
+        AddHandler ButtonSetGenIO.Click, AddressOf ButtonSetGenIO_Click
+        AddHandler ButtonSetManualIntTiming.Click, AddressOf ButtonSetManualIntTiming_Click
+        AddHandler ButtonSetMaterialPath.Click, AddressOf ButtonSetMaterialPath_Click
+        AddHandler ButtonSetMaterial.Click, AddressOf ButtonSetMaterial_Click
+        AddHandler ButtonSetMaxSamplingTime.Click, AddressOf ButtonSetMaxSamplingTime_Click
+        AddHandler ButtonSetN.Click, AddressOf ButtonSetN_Click
+        AddHandler ButtonSetOperatorID.Click, AddressOf ButtonSetOperatorID_Click
+        AddHandler ButtonSetOpticsConfig.Click, AddressOf ButtonSetOpticsConfig_Click
+        AddHandler ButtonSetRecipePath.Click, AddressOf ButtonSetRecipePath_Click
+        AddHandler ButtonSetRecipe.Click, AddressOf ButtonSetRecipe_Click
+        AddHandler ButtonSetRoughness.Click, AddressOf ButtonSetRoughness_Click
+        AddHandler ButtonSetSampleID.Click, AddressOf ButtonSetSampleID_Click
+        AddHandler ButtonSetThickness.Click, AddressOf ButtonSetThickness_Click
+        AddHandler ButtonShowBaselineDialog.Click, AddressOf ButtonShowBaselineDialog_Click
+        AddHandler ButtonShowDiagnostics.Click, AddressOf ButtonShowDiagnostics_Click
+        AddHandler ButtonShowRecipeInfo.Click, AddressOf ButtonShowRecipeInfo_Click
+        AddHandler ButtonSpecTypeRefresh.Click, AddressOf ButtonSpecTypeRefresh_Click
+        AddHandler ButtonStartMonitoring.Click, AddressOf ButtonStartMonitoring_Click
+        AddHandler ButtonStop.Click, AddressOf ButtonStop_Click
+        AddHandler CheckBoxBaselineHardwareAdjustInhibit.CheckedChanged, AddressOf CheckBoxBaselineHardwareAdjustInhibit_CheckedChanged
+        AddHandler CheckBoxBaselineHardwareAdjustRequested.CheckedChanged, AddressOf CheckBoxBaselineHardwareAdjustRequested_CheckedChanged
+        AddHandler CheckBoxFIRemoteGUIVisibleAtStartup.CheckedChanged, AddressOf CheckBoxFIRemoteGUIVisibleAtStartup_CheckedChanged
+        AddHandler CheckBoxFIRemoteShowUserInterface.CheckedChanged, AddressOf CheckBoxFIRemoteShowUserInterface_CheckedChanged
+        AddHandler CheckBoxStartupNoFIRemoteGUI.CheckedChanged, AddressOf CheckBoxStartupNoFIRemoteGUI_CheckedChanged
+        AddHandler ComboBoxAcqManualTimingSpecIndex.SelectedIndexChanged, AddressOf ComboBoxAcqManualTimingSpecIndex_SelectedIndexChanged
+        AddHandler ComboBoxFIRemoteUIStartupState.SelectedIndexChanged, AddressOf ComboBoxFIRemoteUIStartupState_SelectedIndexChanged
+        AddHandler ComboMeasChannel.SelectedIndexChanged, AddressOf ComboMeasChannel_SelectedIndexChanged
+        AddHandler Me.FormClosing, AddressOf FormFIRemote_FormClosing
+        AddHandler Me.Load, AddressOf FormFIRemote_Load
+        AddHandler RadioButtonAcqSettingShortWavelen.CheckedChanged, AddressOf RadioButtonAcqSettingShortWavelen_CheckedChanged
+        AddHandler RadioButtonAcqSettingLongWavelen.CheckedChanged, AddressOf RadioButtonAcqSettingShortWavelen_CheckedChanged
+        AddHandler RadioButtonAcqSettingAnyWavelen.CheckedChanged, AddressOf RadioButtonAcqSettingShortWavelen_CheckedChanged
+        AddHandler RadioButtonAcqSettingExtRangeWavelen.CheckedChanged, AddressOf RadioButtonAcqSettingShortWavelen_CheckedChanged
+        AddHandler RadioButtonAcqTimingRecommended.CheckedChanged, AddressOf RadioButtonAcqTimingRecommended_CheckedChanged
+        AddHandler RadioButtonAcqTimingMaximum.CheckedChanged, AddressOf RadioButtonAcqTimingRecommended_CheckedChanged
+        AddHandler RadioButtonAcqTimingManual.CheckedChanged, AddressOf RadioButtonAcqTimingRecommended_CheckedChanged
+        AddHandler RadioButtonMeasureSample.CheckedChanged, AddressOf RadioButtonMeasureSample_CheckedChanged
+        AddHandler RadioButtonSkipSampleMeas.CheckedChanged, AddressOf RadioButtonSkipSampleMeas_CheckedChanged
+        AddHandler RadioButtonSpecifySampleReflectance.CheckedChanged, AddressOf RadioButtonSpecifySampleReflectance_CheckedChanged
+        AddHandler RadioButtonUseOldSampleSpec.CheckedChanged, AddressOf RadioButtonUseOldSampleSpec_CheckedChanged
+        AddHandler TabControlCommandCategories.SelectedIndexChanged, AddressOf TabControlCommandCategories_SelectedIndexChanged
+
     End Sub
 
     'Required by the Windows Form Designer
