@@ -4,8 +4,9 @@ Imports FIRemoteTestCS
 
 ''' <summary>
 ''' Opens FormFIRemote on the test's thread as the program does (New, then Show runs Load) on an instrument shaped by
-''' the stand-in's environment settings, and answers each modal window that a handler opens: message boxes are read
-''' into Messages, an input or file box gets the next queued text, and the next queued button is clicked.
+''' the stand-in's environment settings, and answers each modal window that a handler opens: a message box's text (any
+''' other window's title) goes to Messages, an input or file box gets the next queued text, then the queued button or
+''' else OK, Yes, Save or Open is clicked.
 ''' </summary>
 Friend Class FormDriver
     Implements IDisposable
@@ -31,18 +32,40 @@ Friend Class FormDriver
         mAnswers.Enqueue({typed, button})
     End Sub
 
-    ''' <summary>Clicks the button and gives the messages shown meanwhile.</summary>
+    ''' <summary>Brings the button's tab pages to the front, clicks it and gives the messages shown meanwhile.</summary>
     Public Function Click(ByVal theButton As Button) As List(Of String)
         Messages.Clear()
+        Dim theParent As Control = theButton.Parent
+        While theParent IsNot Nothing
+            Dim thePage As TabPage = TryCast(theParent, TabPage)
+            If thePage IsNot Nothing AndAlso DirectCast(thePage.Parent, TabControl).SelectedTab IsNot thePage Then
+                DirectCast(thePage.Parent, TabControl).SelectedTab = thePage
+            End If
+            theParent = theParent.Parent
+        End While
+        Application.DoEvents()
         theButton.PerformClick()
         Application.DoEvents()
         Return Messages
     End Function
 
-    ''' <summary>The last message shown by a click.</summary>
+    ''' <summary>The last message shown by a click, or Nothing.</summary>
     Public Function ClickMessage(ByVal theButton As Button) As String
         Return Click(theButton).LastOrDefault()
     End Function
+
+    ''' <summary>Picks a channel or system by its name in the combo, as a user does.</summary>
+    Public Sub Pick(ByVal name As String)
+        Form.ComboMeasChannel.SelectedItem = name
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Sample, reference, background and commit on the Baseline tab, for the selected channel.</summary>
+    Public Sub CommitBaseline()
+        For Each theButton As Button In {Form.ButtonAcquireSample, Form.ButtonAcquireReference, Form.ButtonAcquireBackground, Form.ButtonBaselineCommit}
+            Assert.Empty(Click(theButton))
+        Next
+    End Sub
 
     ''' <summary>Pumps the form's messages until the condition holds or the time runs out.</summary>
     Public Shared Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 10) As Boolean
@@ -54,10 +77,15 @@ Friend Class FormDriver
         Return condition()
     End Function
 
+    ''' <summary>The instrument's own window, while it is open.</summary>
+    Public Shared Function InstrumentWindow() As Form
+        Return Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Text = "FIRemote")
+    End Function
+
     Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
         For Each theDialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToArray()
             Dim theText As FieldInfo = theDialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-            If theText IsNot Nothing Then Messages.Add(CStr(theText.GetValue(theDialog)))
+            Messages.Add(If(theText Is Nothing, theDialog.Text, CStr(theText.GetValue(theDialog))))
             Dim theAnswer As String() = If(mAnswers.Count > 0, mAnswers.Dequeue(), {Nothing, Nothing})
             Dim theControls As Control() = theDialog.Controls.Cast(Of Control)().ToArray()
             If theAnswer(0) IsNot Nothing Then
