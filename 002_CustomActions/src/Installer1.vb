@@ -782,7 +782,7 @@ Imports System.Runtime.InteropServices
                     ElseIf fileSource.Contains(mkSourceCodeDirFragment) Then
                         targetFile = ""
                     ElseIf fileSource.Contains(mkHelpDirFragment) Then
-                        targetFile = targetDir & mkTargetHelpFolderName
+                        targetFile = targetDir & mkTargetHelpFolderName & fileInfo.Name
                     ElseIf fileSource.Contains(mkUpdateDirFragment) Then
                         targetFile = targetDir + fileInfo.Name
                     ElseIf fileSource.Contains(mkPrecisionDirFragment) Then

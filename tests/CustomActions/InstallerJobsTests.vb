@@ -19,7 +19,7 @@ Public Class InstallerJobsTests
     Public Sub New()
         For Each theFile As String In {"StdRecipes/a.fitrp", "StdMaterials/SiO2.fimat", "ExampleSpectra/ex.fmspe",
                                        "CustomRecipes/c.fitrp", "CustomRecipes/d.fibr", "CustomClient/MyClient.exe",
-                                       "CustomClient/FIRemoteTestCS.exe", "SpecData/Spec_" & mkGuid & "_0.fmsdf",
+                                       "CustomClient/FIRemoteTestCS.exe", "Help/Manual.chm", "SpecData/Spec_" & mkGuid & "_0.fmsdf",
                                        "SpecData/Spec_" & mkGuid & "_1.fmsdf", "SpecData/Spec_" & mkGuid & "_3.fmsdf",
                                        "SpecData/Spec_" & mkGuid & "_Blue_0.fmsdf", "SpecData/Con_" & mkGuid & ".fmcdf"}
             Directory.CreateDirectory(Path.GetDirectoryName(Path.Combine(mSetup, theFile)))
@@ -97,6 +97,7 @@ Public Class InstallerJobsTests
 
         Assert.False(File.Exists(Common("Recipes", "a.fitrp")))
         Assert.False(File.Exists(Common("ImportRecipes", "d.fibr")))
+        Assert.False(File.Exists(Path.Combine(mTarget, "Help", "Manual.chm")))
         Assert.True(File.Exists(Common("Material", "SiO2.fimat")))
         Assert.False(Directory.Exists(Path.Combine(mTarget, "ExampleSpectra")))
         Assert.False(Directory.Exists(Path.Combine(mTarget, "InstRpr")))

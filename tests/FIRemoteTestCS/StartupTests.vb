@@ -26,6 +26,14 @@ Public Class StartupTests
     End Sub
 
     <Fact>
+    Public Sub UnknownHardwareShowsTheConstructorWarning()
+        Using theDriver As New FormDriver(hardware:="laser")
+            Assert.Equal({"Startup warning. Message is: Unknown hardware 'laser': using reflectance hardware."}, theDriver.Messages)
+            Assert.Equal("R-1", theDriver.Form.ComboMeasChannel.Items(1))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub WithoutASystemTheMonitorTabIsHidden()
         Using theDriver As New FormDriver(systems:=0)
             Assert.Equal({"R-1"}, theDriver.Form.ComboMeasChannel.Items.Cast(Of String)())
