@@ -61,10 +61,9 @@ Namespace Filmetrics
         End Enum
 
         Public Delegate Sub ShutdownRequestedHandler(ByVal e As FormClosingEventArgs)
-        Public Delegate Sub SystemMeasurementCompletedHandler(ByVal systemGuid As Guid, ByVal theResults As FIMeasResultValuesOnly)
 
         Public Event ShutdownRequested As ShutdownRequestedHandler
-        Public Event SystemMeasurementCompleted As SystemMeasurementCompletedHandler
+        Public Event SystemMeasurementCompleted(ByVal systemGuid As Guid, ByVal theResults As FIMeasResultValuesOnly)
 
         Public Class ArgumentException : Inherits System.ArgumentException
             Public Sub New(ByVal message As String, ByVal paramName As String)
@@ -283,11 +282,11 @@ Namespace Filmetrics
                 theHW = "reflectance"
             End If
 
-            For theIndex As Integer = 1 To EnvironmentCount("FIREMOTE_CHANNELS", 1)
+            For theIndex As Integer = 1 To EnvironmentCount("FIREMOTE_CHANNELS", 1, 1)
                 mChannels.Add(New Channel With {.HWName = If(theHW = "rt", "RT", "R") & "-" & theIndex.ToString(), .IsRT = (theHW = "rt"),
                                                 .Optics = If(theHW = "rt", OpticsConfigSystemTypes.None, OpticsConfigSystemTypes.ReflectionProbe)})
             Next
-            For theIndex As Integer = 1 To EnvironmentCount("FIREMOTE_SYSTEMS", 1)
+            For theIndex As Integer = 1 To EnvironmentCount("FIREMOTE_SYSTEMS", 1, 0)
                 mSystems.Add(New MeasSystem With {.Name = "System " & theIndex.ToString(), .HWName = "Monitor-" & theIndex.ToString()})
             Next
             mActiveChannel = mChannels(0)
@@ -303,9 +302,9 @@ Namespace Filmetrics
             End If
         End Sub
 
-        Private Shared Function EnvironmentCount(ByVal name As String, ByVal theDefault As Integer) As Integer
+        Private Shared Function EnvironmentCount(ByVal name As String, ByVal theDefault As Integer, ByVal theLeast As Integer) As Integer
             Dim theValue As Integer
-            If Integer.TryParse(Environment.GetEnvironmentVariable(name), theValue) AndAlso theValue >= 0 Then Return theValue
+            If Integer.TryParse(Environment.GetEnvironmentVariable(name), theValue) AndAlso theValue >= theLeast Then Return theValue
             Return theDefault
         End Function
 
@@ -423,10 +422,7 @@ Namespace Filmetrics
         End Property
 
         ''' <summary>Without a spectrometer index: every spectrometer of the active channel.</summary>
-        Public Property IntegrationTime_ms As Double
-            Get
-                Return mActiveChannel.IntegrationTime_ms(0)
-            End Get
+        Public WriteOnly Property IntegrationTime_ms As Double
             Set(ByVal value As Double)
                 If value <= 0 Then Throw New ArgumentException("The integration time must be above 0 ms.", "IntegrationTime_ms")
                 mActiveChannel.IntegrationTime_ms = {value, value}
@@ -439,10 +435,7 @@ Namespace Filmetrics
             End Get
         End Property
 
-        Public Property IntegrationCycles As Integer
-            Get
-                Return mActiveChannel.IntegrationCycles(0)
-            End Get
+        Public WriteOnly Property IntegrationCycles As Integer
             Set(ByVal value As Integer)
                 If value < 1 Then Throw New ArgumentException("At least one cycle is needed.", "IntegrationCycles")
                 mActiveChannel.IntegrationCycles = {value, value}
@@ -658,19 +651,13 @@ Namespace Filmetrics
             End Using
         End Sub
 
-        Public Property BaselineHardwareAdjustInhibit As Boolean
-            Get
-                Return mActiveChannel.AdjustInhibit
-            End Get
+        Public WriteOnly Property BaselineHardwareAdjustInhibit As Boolean
             Set(ByVal value As Boolean)
                 mActiveChannel.AdjustInhibit = value
             End Set
         End Property
 
-        Public Property BaselineHardwareAdjustRequested As Boolean
-            Get
-                Return mActiveChannel.AdjustRequested
-            End Get
+        Public WriteOnly Property BaselineHardwareAdjustRequested As Boolean
             Set(ByVal value As Boolean)
                 mActiveChannel.AdjustRequested = value
             End Set
@@ -1149,7 +1136,7 @@ Namespace Filmetrics
             Finally
                 Threading.Monitor.Exit(theSystem)
             End Try
-            RaiseEvent SystemMeasurementCompleted(theSystem.Guid, theResults)
+            If theSystem.Monitoring Then RaiseEvent SystemMeasurementCompleted(theSystem.Guid, theResults)
         End Sub
 
         Private Function MonitorMeasure(ByVal theSystem As MeasSystem) As FIMeasResultValuesOnly
@@ -1240,10 +1227,7 @@ Namespace Filmetrics
 
 #Region "Window"
 
-        Public Property GUIVisible As Boolean
-            Get
-                Return mWindow IsNot Nothing AndAlso mWindow.Visible
-            End Get
+        Public WriteOnly Property GUIVisible As Boolean
             Set(ByVal value As Boolean)
                 If mWindow IsNot Nothing Then mWindow.Visible = value
             End Set
