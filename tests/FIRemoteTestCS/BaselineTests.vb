@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 3 and 4: the baseline steps and the baseline hardware adjustments, clicked on the Baseline tab.
+''' Jobs 3 to 5: the baseline steps, the baseline hardware adjustments and the acquisition that a baseline allows.
 ''' </summary>
 Public Class BaselineTests
 
@@ -9,7 +9,8 @@ Public Class BaselineTests
             theDriver.Pick("R-1")
             Assert.StartsWith("Invalid acquisition settings.", theDriver.ClickMessage(theDriver.Form.ButtonAcquire))
             theDriver.CommitBaseline()
-            Assert.StartsWith("Reflectance spectrum successfully acquired.", theDriver.ClickMessage(theDriver.Form.ButtonAcquire))
+            Assert.Matches("^Reflectance spectrum successfully acquired\. Center data point is Wavelength=64\d[.,]\d+ nm, Reflectance=\d+[.,]\d\d%$",
+                           theDriver.ClickMessage(theDriver.Form.ButtonAcquire))
         End Using
     End Sub
 

@@ -1,7 +1,7 @@
 Imports FIRemoteTestCS
 
 ''' <summary>
-''' Jobs 5 to 8, 11 and 12: acquire, analyze, measure, the speed tests, the layer parameters, the IDs and the
+''' Jobs 6 to 8, 11 and 12: analyze, measure, the speed tests, the layer parameters, the IDs and the
 ''' spectrum files and buffers, on the simulated 500 nm SiO2 layer.
 ''' </summary>
 Public Class MeasurementTests
@@ -12,14 +12,6 @@ Public Class MeasurementTests
         theDriver.CommitBaseline()
         Return theDriver
     End Function
-
-    <Fact>
-    Public Sub AcquireReportsTheCentrePoint()
-        Using theDriver As FormDriver = Ready()
-            Assert.Matches("^Reflectance spectrum successfully acquired\. Center data point is Wavelength=64\d[.,]\d+ nm, Reflectance=\d+[.,]\d\d%$",
-                           theDriver.ClickMessage(theDriver.Form.ButtonAcquire))
-        End Using
-    End Sub
 
     <Fact>
     Public Sub AnalyzeAndMeasureShowTheFittedThickness()
