@@ -1,3 +1,5 @@
+Imports FIRemoteTestCS
+
 ''' <summary>
 ''' Jobs 3 to 5: the baseline steps, the baseline hardware adjustments and the acquisition that a baseline allows.
 ''' </summary>
@@ -17,7 +19,7 @@ Public Class BaselineTests
     <Fact>
     Public Sub ReferenceNeedsASampleAnEarlierSampleOrAGivenReflectance()
         Using theDriver As New FormDriver()
-            Dim theForm As Global.FIRemoteTestCS.FormFIRemote = theDriver.Form
+            Dim theForm As FormFIRemote = theDriver.Form
             Assert.Contains("acquire the sample first", theDriver.ClickMessage(theForm.ButtonAcquireReference))
 
             theForm.RadioButtonSkipSampleMeas.Checked = True
@@ -38,7 +40,7 @@ Public Class BaselineTests
     <Fact>
     Public Sub SampleRadiosEnableTheirOwnControls()
         Using theDriver As New FormDriver()
-            Dim theForm As Global.FIRemoteTestCS.FormFIRemote = theDriver.Form
+            Dim theForm As FormFIRemote = theDriver.Form
             Assert.True(theForm.ButtonAcquireSample.Enabled)
             Assert.False(theForm.TextBoxUserSpecifiedSampleReflectance.Enabled)
             theForm.RadioButtonSkipSampleMeas.Checked = True
@@ -52,7 +54,7 @@ Public Class BaselineTests
     <Fact>
     Public Sub ReferenceTOnRAndTHardwareGivesTheSecondSpectrum()
         Using theDriver As New FormDriver(hardware:="rt")
-            Dim theForm As Global.FIRemoteTestCS.FormFIRemote = theDriver.Form
+            Dim theForm As FormFIRemote = theDriver.Form
             theDriver.Pick("RT-1")
             Assert.False(theForm.GroupBoxOpticsConfig.Visible)
             Assert.Contains("Acquire the reference first", theDriver.ClickMessage(theForm.ButtonAquireReferenceT))
@@ -70,7 +72,7 @@ Public Class BaselineTests
     <Fact>
     Public Sub CommitNeedsReferenceAndBackgroundAndRecoverACommittedBaseline()
         Using theDriver As New FormDriver()
-            Dim theForm As Global.FIRemoteTestCS.FormFIRemote = theDriver.Form
+            Dim theForm As FormFIRemote = theDriver.Form
             Assert.Equal("Error: There is no committed baseline to recover.", theDriver.ClickMessage(theForm.ButtonRecover))
             Assert.Contains("acquire the reference first", theDriver.ClickMessage(theForm.ButtonAcquireBackground))
             Assert.Empty(theDriver.Click(theForm.ButtonAcquireSample))
@@ -86,7 +88,7 @@ Public Class BaselineTests
     <Fact>
     Public Sub HardwareAdjustStatusFollowsTheCommitAndTheTwoBoxes()
         Using theDriver As New FormDriver()
-            Dim theForm As Global.FIRemoteTestCS.FormFIRemote = theDriver.Form
+            Dim theForm As FormFIRemote = theDriver.Form
             Dim theStatus As String = theDriver.ClickMessage(theForm.ButtonGetBaselineHardwareAdjustStatus)
             Assert.Contains("NeedsPeriodicAdjustment=True", theStatus)
             Assert.Contains("AdjustmentRecommendedNow=True", theStatus)
