@@ -4,7 +4,7 @@ Imports CustomActions
 
 ''' <summary>
 ''' Install, Uninstall and Rollback through Installer1 with Context set as Windows Installer sets it, on a setup
-''' folder made here. regsvr32.exe must be on PATH (the README's test command puts the stand-in there).
+''' folder made here. regsvr32.exe and icacls must be on PATH (the README's test command puts the stand-ins there).
 ''' </summary>
 Public Class InstallerJobsTests
     Implements IDisposable
@@ -41,7 +41,7 @@ Public Class InstallerJobsTests
         theInstaller.Context = New InstallContext()
         theInstaller.Context.Parameters("sourceDir") = mSetup & "\"
         theInstaller.Context.Parameters("targetDir") = mTarget & "\"
-        theInstaller.Context.Parameters("commonDir") = mCommon & "\"
+        theInstaller.Context.Parameters("commonDir") = mRoot & "\common\"
         theInstaller.Context.Parameters("allUsers") = ""
         Return theInstaller
     End Function
@@ -66,8 +66,10 @@ Public Class InstallerJobsTests
                      Directory.GetFiles(Common("SpecData")).Select(AddressOf Path.GetFileName).OrderBy(Function(n) n, StringComparer.Ordinal))
         Assert.Equal(Path.Combine(mTarget & "\", "MyClient.exe"), File.ReadAllLines(mDesktopLink)(0))
         Assert.False(File.Exists(Path.Combine(Path.GetDirectoryName(mDesktopLink), "FIRemoteTestCS.exe.lnk")))
-        ' Folder permissions can't be set here (no cacls/icacls): the code logs that step and goes on.
-        Assert.Single(Directory.GetFiles(Common("logs"), "FM7InstallException_*.txt"))
+        ' No step failed, and the folder above the common one, all beneath it too, is writable by everyone.
+        Assert.False(Directory.Exists(Common("logs")))
+        Dim theStat As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("stat", "-c %A " & Common("Recipes")) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Assert.Equal("drwxrwxrwx", theStat.StandardOutput.ReadToEnd().Trim())
     End Sub
 
     <Fact>
@@ -82,8 +84,9 @@ Public Class InstallerJobsTests
         Directory.Delete(Common("Material"), True)
         NewInstaller().Install(New Hashtable())
         Assert.False(File.Exists(Common("Material", "SiO2.fimat")))
+        NewInstaller().Install(New Hashtable())
         Assert.Contains("sourceDir=", File.ReadAllText(Common("logs", "FM7InstallException_" & GetType(Installer1).Assembly.GetName().Version.ToString() & ".txt")))
-        ' The second run renamed the first run's log.
+        ' The third run renamed the second run's log.
         Assert.Equal(2, Directory.GetFiles(Common("logs")).Length)
     End Sub
 
