@@ -256,6 +256,7 @@ Namespace Filmetrics
         Private Const mkUnsubtractedOffset As Single = 0.01F
         Private Const mkAdjustPeriodHours As Double = 24.0
         Private Const mkMonitorPeriod_ms As Integer = 500
+        Private Const mkMaxThickness As Single = 3000.0F
 
         Private ReadOnly mLock As New Object
         Private mChannels As New List(Of Channel)
@@ -724,7 +725,7 @@ Namespace Filmetrics
         End Sub
 
         Public Sub SetThickness(ByVal guid As Guid, ByVal layerID As Integer, ByVal thickness As Single)
-            If thickness < 0 Then Throw New ArgumentException("The thickness must not be negative.", "thickness")
+            If thickness < 0 OrElse thickness > mkMaxThickness Then Throw New ArgumentException("The thickness must be from 0 to " & mkMaxThickness.ToString() & " nm.", "thickness")
             LayerOf(guid, layerID).Thickness = thickness
         End Sub
 
@@ -927,7 +928,7 @@ Namespace Filmetrics
             Dim theChannel As Channel = ChannelOf(guid)
             Dim theLines As String() = Nothing
             Analyze(theChannel, theLines)
-            Dim theResults As New FIMeasResults(Summary(theChannel, theLines))
+            Dim theResults As New FIMeasResults(Summary("Channel: " & theChannel.HWName, theLines))
             If authenticate Then
                 theChannel.History.Add(theResults)
                 UpdateWindow()
@@ -976,7 +977,7 @@ Namespace Filmetrics
             Dim theBestError As Double = Double.MaxValue
             Dim theStep As Single = 2.0F
             Dim theLow As Single = 0.0F
-            Dim theHigh As Single = 3000.0F
+            Dim theHigh As Single = mkMaxThickness
             For thePass As Integer = 1 To 3
                 Dim theThickness As Single = theLow
                 While theThickness <= theHigh
@@ -1001,9 +1002,9 @@ Namespace Filmetrics
             Return {theBest}
         End Function
 
-        Private Function Summary(ByVal theChannel As Channel, ByVal theLines As IEnumerable(Of String)) As String
+        Private Function Summary(ByVal theHeading As String, ByVal theLines As IEnumerable(Of String)) As String
             Dim theText As New Text.StringBuilder("{\rtf1\ansi ")
-            For Each theLine As String In {"Channel: " & theChannel.HWName, "Sample ID: " & SampleID, "Operator ID: " & OperatorID}.Concat(theLines)
+            For Each theLine As String In {theHeading, "Sample ID: " & SampleID, "Operator ID: " & OperatorID}.Concat(theLines)
                 theText.Append(theLine.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}")).Append("\par ")
             Next
             Return theText.Append("}").ToString()
@@ -1013,10 +1014,11 @@ Namespace Filmetrics
             IO.File.WriteAllBytes(fileName, SaveSpectrumToBuffer())
         End Sub
 
+        ''' <summary>Plain text: R or T on the first line, then a line per point, wavelength and value.</summary>
         Public Function SaveSpectrumToBuffer() As Byte()
             Dim theSpectrum As Spectrum = mActiveChannel.Current
             If theSpectrum Is Nothing Then Throw New IllegalCommandException("There is no spectrum to save.")
-            Dim theText As New Text.StringBuilder
+            Dim theText As New Text.StringBuilder(If(theSpectrum.IsReflectance, "R", "T") & ControlChars.Lf)
             For theIndex As Integer = 0 To theSpectrum.Wavelengths.Length - 1
                 theText.Append(theSpectrum.Wavelengths(theIndex).ToString("R", CultureInfo.InvariantCulture)).Append(ControlChars.Tab)
                 theText.Append(theSpectrum.Values(theIndex).ToString("R", CultureInfo.InvariantCulture)).Append(ControlChars.Lf)
@@ -1031,12 +1033,13 @@ Namespace Filmetrics
 
         Public Sub OpenSpectrumFromBuffer(ByVal buffer As Byte())
             Dim theLines As String() = Text.Encoding.ASCII.GetString(buffer).Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
-            Dim theSpectrum As New Spectrum With {.Wavelengths = New Single(theLines.Length - 1) {}, .Values = New Single(theLines.Length - 1) {}}
-            For theIndex As Integer = 0 To theLines.Length - 1
+            If theLines.Length = 0 OrElse (theLines(0) <> "R" AndAlso theLines(0) <> "T") Then Throw New ArgumentException("Line 1 is not R or T.", "buffer")
+            Dim theSpectrum As New Spectrum With {.IsReflectance = (theLines(0) = "R"), .Wavelengths = New Single(theLines.Length - 2) {}, .Values = New Single(theLines.Length - 2) {}}
+            For theIndex As Integer = 1 To theLines.Length - 1
                 Dim theFields As String() = theLines(theIndex).Split(ControlChars.Tab)
                 If theFields.Length <> 2 OrElse
-                    Not Single.TryParse(theFields(0), NumberStyles.Float, CultureInfo.InvariantCulture, theSpectrum.Wavelengths(theIndex)) OrElse
-                    Not Single.TryParse(theFields(1), NumberStyles.Float, CultureInfo.InvariantCulture, theSpectrum.Values(theIndex)) Then
+                    Not Single.TryParse(theFields(0), NumberStyles.Float, CultureInfo.InvariantCulture, theSpectrum.Wavelengths(theIndex - 1)) OrElse
+                    Not Single.TryParse(theFields(1), NumberStyles.Float, CultureInfo.InvariantCulture, theSpectrum.Values(theIndex - 1)) Then
                     Throw New ArgumentException("Line " & (theIndex + 1).ToString() & " is not a wavelength and a value.", "buffer")
                 End If
             Next
@@ -1133,6 +1136,9 @@ Namespace Filmetrics
             Try
                 If Not theSystem.Monitoring Then Return
                 theResults = MonitorMeasure(theSystem)
+            Catch theException As Exception
+                ' A failed acquisition or analysis drops this tick; monitoring goes on.
+                Return
             Finally
                 Threading.Monitor.Exit(theSystem)
             End Try
@@ -1146,10 +1152,11 @@ Namespace Filmetrics
                 Acquire(theChannel)
                 Dim theChannelLines As String() = Nothing
                 theValues.Add(Analyze(theChannel, theChannelLines))
+                theLines.Add("Channel: " & theChannel.HWName)
                 theLines.AddRange(theChannelLines)
             Next
             Dim theElapsed As Single = CSng(theSystem.Started.Elapsed.TotalSeconds)
-            theSystem.Latest = New FIMeasResultValuesOnly(theElapsed, theValues, Summary(mChannels(0), theLines))
+            theSystem.Latest = New FIMeasResultValuesOnly(theElapsed, theValues, Summary("System: " & theSystem.HWName, theLines))
             If theSystem.AutoSave Then
                 IO.File.AppendAllText(theSystem.AutoSaveBase & ".csv", String.Join(",", {theElapsed.ToString("0.000", CultureInfo.InvariantCulture), SampleID, OperatorID}.Concat(
                     theValues.Select(Function(v) v(0).ToString("0.0", CultureInfo.InvariantCulture)))) & Environment.NewLine)
