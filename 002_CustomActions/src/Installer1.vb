@@ -590,28 +590,28 @@ Imports System.Runtime.InteropServices
             retCode = Nothing
 
             'Determine users privilege
-            Dim administrators As New Security.Principal.SecurityIdentifier("S-1-1-0")
+            Dim administrators As New Security.Principal.SecurityIdentifier("S-1-5-32-545")
             userName = administrators.Translate(GetType(Security.Principal.NTAccount)).ToString()
 
             If ver.Major = 5 AndAlso ver.Minor = 1 Then ' Windows XP
-                ' Set C:\Common files child folder Everyone:Full Control
-                retCode = winShell.run("cacls " + fullCommonDirPath + " /E /T /C /G " + userName + ":F", 2, True)
+                ' Set C:\Common files child folder Users:Change
+                retCode = winShell.run("cacls " + fullCommonDirPath + " /E /T /C /G " + userName + ":C", 2, True)
             ElseIf ver.Major = 6 Then ' Windows 7 or Vista
-                ' Set C:\Common files child folder Everyone:Full Control
-                retCode = winShell.run("icacls " + fullCommonDirPath + " /grant " + userName + ":(OI)(CI)(F) /T /C /L /Q", 2, True)
+                ' Set C:\Common files child folder Users:Modify
+                retCode = winShell.run("icacls " + fullCommonDirPath + " /grant " + userName + ":(OI)(CI)(M) /T /C /L /Q", 2, True)
             End If
 
-            ' Set C:\Common files folder Authenticated Users:Full Control
+            ' Set C:\Common files folder Users:Change or Modify
             If CInt(retCode) Then
                 Dim users As New Security.Principal.SecurityIdentifier("S-1-5-32-545")
                 usersGroupName = users.Translate(GetType(Security.Principal.NTAccount)).ToString()
                 If ver.Major = 5 AndAlso ver.Minor = 1 Then ' Windows XP
-                    retCode = winShell.run("cacls " + fullCommonDirPath + " /E /T /C /G " + usersGroupName + ":F", 2, True)
+                    retCode = winShell.run("cacls " + fullCommonDirPath + " /E /T /C /G " + usersGroupName + ":C", 2, True)
                     If CInt(retCode) Then
                         Throw New Exception("Unable to set security permissions")
                     End If
                 ElseIf ver.Major = 6 Then  ' Windows 7 or Vista
-                    retCode = winShell.run("icacls " + fullCommonDirPath + " /grant " + usersGroupName + ":(OI)(CI)(F) /T /C /L /Q", 2, True)
+                    retCode = winShell.run("icacls " + fullCommonDirPath + " /grant " + usersGroupName + ":(OI)(CI)(M) /T /C /L /Q", 2, True)
                     If CInt(retCode) Then
                         Throw New Exception("Unable to set security permissions")
                     End If
@@ -788,13 +788,13 @@ Imports System.Runtime.InteropServices
                     ElseIf fileSource.Contains(mkPrecisionDirFragment) Then
                         targetFile = mySetupFolder + mkTargetPrecisionFolderName & fileInfo.Name
                     ElseIf fileSource.Contains(mkCustomTemplatesDirFragment) Then
-                        targetFile = mySetupFolder + mkCustomTemplatesFolderName & fileInfo.Name
+                        targetFile = commonFilesTargetDir & mkTargetTemplateFolderName + fileRelativeName.Substring(fileRelativeName.IndexOf(IO.Path.DirectorySeparatorChar) + 1)
                     ElseIf fileSource.Contains(mkStdPatternsDirFragment) Then
-                        targetFile = mySetupFolder + mkStdPatternsDirFragment & fileInfo.Name
+                        targetFile = mySetupFolder + mkStdPatternsDirFragment + "\" & fileInfo.Name
                     ElseIf fileSource.Contains(mkCustomPatternsDirFragment) Then
                         targetFile = ""
                     ElseIf fileSource.Contains(mkStdCalPatternsDirFragment) Then
-                        targetFile = commonFilesTargetDir & mkStdCalPatternsDirFragment & fileInfo.Name
+                        targetFile = commonFilesTargetDir & mkStdCalPatternsDirFragment + "\" & fileInfo.Name
                     ElseIf fileSource.Contains(mkCustomStageDataDirFragment) Then
                         targetFile = ""
                     End If

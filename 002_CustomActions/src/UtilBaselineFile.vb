@@ -257,17 +257,17 @@ Friend Class UtilBaselineFile
             FNSplit = sourceFilename.Split("_")
 
             ' Three parts means a default baseline, e.g. "Spec_SN_0.fmsdf" gives the pattern
-            ' "Spec_SN*.fmsdf". That pattern also matches named files such as
+            ' "Spec_SN_*.fmsdf". That pattern also matches named files such as
             ' "Spec_SN_Blue_0.fmsdf", so below only three-part matches are deleted and named
             ' baselines for the serial are kept.
             If FNSplit.Length = 3 Then
-                searchPattern = FNSplit(0) + "_" + FNSplit(1) + "*" + FileExt
+                searchPattern = FNSplit(0) + "_" + FNSplit(1) + "_*" + FileExt
                 useDefaultBaselineNoBrackets = True
             Else
-                ' A named source such as "Spec_SN_Blue_0.fmsdf" gives "Spec_SN_Blue*.fmsdf",
+                ' A named source such as "Spec_SN_Blue_0.fmsdf" gives "Spec_SN_Blue_*.fmsdf",
                 ' which removes every index of that baseline. A source name with fewer than
                 ' three parts throws here.
-                searchPattern = FNSplit(0) + "_" + FNSplit(1) + "_" + FNSplit(2) + "*" + FileExt
+                searchPattern = FNSplit(0) + "_" + FNSplit(1) + "_" + FNSplit(2) + "_*" + FileExt
                 useDefaultBaselineNoBrackets = False
             End If
 

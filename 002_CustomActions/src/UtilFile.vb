@@ -1255,8 +1255,8 @@ Friend Class UtilFile
             aFileReader = New BinaryReader(aFileStream)
             existingFileData = aFileReader.ReadBytes(CInt(aFileReader.BaseStream.Length))
         Finally
-            aFileReader.Close()
-            aFileStream.Close()
+            If aFileReader IsNot Nothing Then aFileReader.Close()
+            If aFileStream IsNot Nothing Then aFileStream.Close()
         End Try
         len = existingFileData.Length
         If len <> newFileContents.Length Then
@@ -1374,7 +1374,7 @@ Friend Class UtilFile
                 If Not String.IsNullOrEmpty(oneLine) Then
                     With oneLine
                         posnOfSep = .IndexOf(",")
-                        If Not Double.TryParse(.Substring(0, posnOfSep), NumberStyles.Float, CultureInfo.InvariantCulture, tempDouble) Then
+                        If posnOfSep < 0 OrElse Not Double.TryParse(.Substring(0, posnOfSep), NumberStyles.Float, CultureInfo.InvariantCulture, tempDouble) Then
                             Throw New Exceptions.File.CorruptedFileException(theFileFullName & " can't be read because it doesn't have the correct format.")
                         End If
                         xList.Add(tempDouble)

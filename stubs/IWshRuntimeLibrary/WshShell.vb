@@ -32,14 +32,15 @@ Namespace IWshRuntimeLibrary
         End Function
 
         ''' <summary>
-        ''' Runs the command line (program, then its arguments) and, when asked to wait, returns its exit code; else 0.
+        ''' Runs the command line (program, then its arguments, their backslashes kept as on Windows) and, when asked to
+        ''' wait, returns its exit code; else 0.
         ''' </summary>
         Public Function Run(ByVal command As String, Optional ByVal windowStyle As Object = Nothing, Optional ByVal waitOnReturn As Object = Nothing) As Integer
             Dim theCommand As String = command.Trim
             Dim theSplitAt As Integer = theCommand.IndexOf(" "c)
             Dim theStartInfo As New Diagnostics.ProcessStartInfo(theCommand, String.Empty)
             If theSplitAt > 0 Then
-                theStartInfo = New Diagnostics.ProcessStartInfo(theCommand.Substring(0, theSplitAt), theCommand.Substring(theSplitAt + 1))
+                theStartInfo = New Diagnostics.ProcessStartInfo(theCommand.Substring(0, theSplitAt), theCommand.Substring(theSplitAt + 1).Replace("\", "\\"))
             End If
             theStartInfo.UseShellExecute = False
             Dim theProcess As Diagnostics.Process = Diagnostics.Process.Start(theStartInfo)

@@ -71,17 +71,18 @@ Public Class BaselineFileRulesTests
     <Fact>
     Public Sub DeleteOldBaselineFileKeepsTheOtherKind()
         Dim theSpec As New UtilBaselineFile(UtilBaselineFile.FileType.Spectrometer)
-        Lay("Spec_G_0.fmsdf", "Spec_G_1.fmsdf", "Spec_G_Blue_0.fmsdf", "Spec_G_Blue_1.fmsdf", "Spec_H_0.fmsdf")
+        ' Serial G2 and baseline name BlueGreen start as G and Blue do, and are not theirs.
+        Lay("Spec_G_0.fmsdf", "Spec_G_1.fmsdf", "Spec_G_Blue_0.fmsdf", "Spec_G_Blue_1.fmsdf", "Spec_G_BlueGreen_0.fmsdf", "Spec_G2_0.fmsdf", "Spec_H_0.fmsdf")
 
         theSpec.DeleteOldBaselineFile(mFolder, "Spec_G_0.fmsdf")
-        Assert.Equal({"Spec_G_Blue_0.fmsdf", "Spec_G_Blue_1.fmsdf", "Spec_H_0.fmsdf"}, Names())
+        Assert.Equal({"Spec_G2_0.fmsdf", "Spec_G_BlueGreen_0.fmsdf", "Spec_G_Blue_0.fmsdf", "Spec_G_Blue_1.fmsdf", "Spec_H_0.fmsdf"}, Names())
 
         theSpec.DeleteOldBaselineFile(mFolder, "Spec_G_Blue_0.fmsdf")
-        Assert.Equal({"Spec_H_0.fmsdf"}, Names())
+        Assert.Equal({"Spec_G2_0.fmsdf", "Spec_G_BlueGreen_0.fmsdf", "Spec_H_0.fmsdf"}, Names())
 
         Lay("Con_G.fmcdf", "Con_H.fmcdf")
         Call New UtilBaselineFile(UtilBaselineFile.FileType.Controller).DeleteOldBaselineFile(mFolder, "Con_G.fmcdf")
-        Assert.Equal({"Con_H.fmcdf", "Spec_H_0.fmsdf"}, Names())
+        Assert.Equal({"Con_H.fmcdf", "Spec_G2_0.fmsdf", "Spec_G_BlueGreen_0.fmsdf", "Spec_H_0.fmsdf"}, Names())
     End Sub
 
     <Fact>

@@ -52,7 +52,16 @@ Public Class InstallerJobsTests
 
     <Fact>
     Public Sub Install_LaysEachFileWhereItBelongs()
-        NewInstaller().Install(New Hashtable())
+        ' A recorder put before icacls on PATH keeps the grant that Install asks for.
+        Dim thePath As String = Environment.GetEnvironmentVariable("PATH")
+        File.WriteAllLines(Path.Combine(mRoot, "icacls"), {"#!/bin/sh", "printf ""%s"" ""$*"" > """ & mRoot & "/grant""", "PATH=""" & thePath & """ exec icacls ""$@"""})
+        Diagnostics.Process.Start("chmod", "+x " & Path.Combine(mRoot, "icacls")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", mRoot & ":" & thePath)
+        Try
+            NewInstaller().Install(New Hashtable())
+        Finally
+            Environment.SetEnvironmentVariable("PATH", thePath)
+        End Try
 
         Assert.True(File.Exists(Common("Recipes", "a.fitrp")))
         Assert.True(File.Exists(Common("Recipes", "c.fitrp")))
@@ -66,10 +75,12 @@ Public Class InstallerJobsTests
                      Directory.GetFiles(Common("SpecData")).Select(AddressOf Path.GetFileName).OrderBy(Function(n) n, StringComparer.Ordinal))
         Assert.Equal(Path.Combine(mTarget & "\", "MyClient.exe"), File.ReadAllLines(mDesktopLink)(0))
         Assert.False(File.Exists(Path.Combine(Path.GetDirectoryName(mDesktopLink), "FIRemoteTestCS.exe.lnk")))
-        ' No step failed, and the folder above the common one, all beneath it too, is writable by everyone.
+        ' No step failed, and the folder above the common one, all beneath it too, is writable by the users.
         Assert.False(Directory.Exists(Common("logs")))
         Dim theStat As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("stat", "-c %A " & Common("Recipes")) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Assert.Equal("drwxrwxrwx", theStat.StandardOutput.ReadToEnd().Trim())
+        ' The users may change those files, not their rights, and no one else may.
+        Assert.Contains(" /grant BUILTIN\Users:(OI)(CI)(M) /T ", File.ReadAllText(Path.Combine(mRoot, "grant")))
     End Sub
 
     <Fact>

@@ -201,7 +201,7 @@ Class CombinedFileInfo
     End Sub
 
     Public Shared Sub WriteIntoCombinedFile(targetFile As String, fileArr As Collection(Of CombinedFileInfo), rootPath As String)
-        Using fs As New System.IO.FileStream(targetFile, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.ReadWrite)
+        Using fs As New System.IO.FileStream(targetFile, System.IO.FileMode.Create, System.IO.FileAccess.ReadWrite)
             Using bw = New System.IO.BinaryWriter(fs)
                 ' mkFileVer is written as the format version and 1 as the compatibility version.
                 ' Any reader whose own version is 1 or higher accepts the file.
