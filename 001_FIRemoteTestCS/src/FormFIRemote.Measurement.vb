@@ -417,7 +417,7 @@ Partial Public Class FormFIRemote
 
         Dim channelOrSystemGuid As Guid = Nothing
         Dim channelName As String = Nothing
-        Dim highChannelID As Integer = 0
+        Dim highSystemID As Integer = 0
 
         'Get the guid of the currently selected combo... 
         'before we zap the contents of the combo box
@@ -445,12 +445,12 @@ Partial Public Class FormFIRemote
         'channel when more than one channel is present.
         'Loop through the systems and check to see if there are any
         'displayable entries for trending systems.
-        highChannelID = mFIRemote.NumberOfSystems - 1
-        ' With one system highChannelID is 0 and this is False. With no systems it is -1 and the
+        highSystemID = mFIRemote.NumberOfSystems - 1
+        ' With one system highSystemID is 0 and this is False. With no systems it is -1 and the
         ' loop below does not run.
-        mHasMultipleMeasurementSystems = (highChannelID > 0)
+        mHasMultipleMeasurementSystems = (highSystemID > 0)
         Dim currentMeasurementSystem As Integer = 0
-        While (currentMeasurementSystem <= highChannelID)
+        While (currentMeasurementSystem <= highSystemID)
 
             'As before, we need to retrieve the channel guid, so there 
             'is a way to map the combo box index to a guid.
@@ -574,7 +574,7 @@ Partial Public Class FormFIRemote
 
         'Display the group box if there are measurement channels or systems. Since the 
         'index of the last system will be -1, this means there are no systems
-        GroupBoxActiveRemoteMeasChannel.Visible = (mHasMultipleMeasurementChannels OrElse highChannelID >= 0)
+        GroupBoxActiveRemoteMeasChannel.Visible = (mHasMultipleMeasurementChannels OrElse highSystemID >= 0)
 
     End Sub 'UpdateChannelOrSystemComboBox
 
@@ -654,7 +654,7 @@ Partial Public Class FormFIRemote
     ''' one.
     ''' </summary>
     Private Sub ComboMeasChannel_SelectedIndexChanged( ByVal sender As Object,  ByVal e As EventArgs)
-        Dim enableChannelSieralNumberDisplay As Boolean = False
+        Dim enableChannelSerialNumberDisplay As Boolean = False
         Try
             'Update the selected meas system for FIRemote as well as take any
             'actions that are necessary.
@@ -676,7 +676,7 @@ Partial Public Class FormFIRemote
                     CheckBoxMonitorAutoSave.Checked = mFIRemote.SystemAutoSave
                     TextBoxMonitorAutoSaveBase.Text = mFIRemote.SystemAutoSaveBaseFileNameAndPath
                 End If
-                enableChannelSieralNumberDisplay = False
+                enableChannelSerialNumberDisplay = False
             Else
                 'When a spectrometer channel is selected, then a single call 
                 'to activate the display tab for that channel is required.
@@ -706,7 +706,7 @@ Partial Public Class FormFIRemote
                     'Add the values to the listbox
                     ListBoxChannelSerialNumbers.Items.Add(("Sub System " & CStr(currChannelIndex + 1) & ": " & mFIRemote.MeasChannelHWSerialNumber(mSelectedMeasChannelOrSystemGuid, currChannelIndex, 0)))
                 Next currChannelIndex
-                enableChannelSieralNumberDisplay = True
+                enableChannelSerialNumberDisplay = True
 
                 'Channels that support General Purpose IO can display their GPIO controls 
                 'if the channel type supports it. GPIO controls are usually provided on 
@@ -717,8 +717,8 @@ Partial Public Class FormFIRemote
             End If
 
             ' Hide serial number information for system channels, show for spectrometers
-            LabelSerialNumber.Visible = enableChannelSieralNumberDisplay
-            ListBoxChannelSerialNumbers.Visible = enableChannelSieralNumberDisplay
+            LabelSerialNumber.Visible = enableChannelSerialNumberDisplay
+            ListBoxChannelSerialNumbers.Visible = enableChannelSerialNumberDisplay
 
 
             'Those controls which only apply to spectrometer channels must now be enabled and disabled depending
@@ -740,9 +740,9 @@ Partial Public Class FormFIRemote
             'correctly.
             ComboBoxAcqManualTimingSpecIndex.SelectedIndex = 0
 
-        Catch fnfe As FIRemote.ArgumentException
+        Catch fre As FIRemote.ArgumentException
             System.Windows.Forms.MessageBox.Show("Invalid function argument. FIRemoteFunction parameter " + _
-                                                fnfe.ParamName + " has the following error: " + fnfe.Message)
+                                                fre.ParamName + " has the following error: " + fre.Message)
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show("Exception caught! " + _
                             ex.ToString())
@@ -831,7 +831,7 @@ Partial Public Class FormFIRemote
                 ' For example, 100 spectra in 2.5 s show 2.50 seconds, 25.0 ms per spectrum and
                 ' 40.0 spectra per second. With 0 entered the loop is skipped, and the Double
                 ' divisions give NaN or Infinity rather than an exception.
-                MessageBox.Show(numberOfOperations.ToString() + " spectra have been successfully acquired. Total time to acquire spectra is " + endTime.Subtract(startTime).TotalSeconds.ToString("0.00") + " seconds. This works out to " + (CDbl(endTime.Subtract(startTime).TotalMilliseconds) / numberOfOperations).ToString("0.0") + " ms per spectrum or " + (CDbl(numberOfOperations) / CDbl(endTime.Subtract(startTime).TotalSeconds)).ToString("0.0") + " spectra per second.")
+                MessageBox.Show(numberOfOperations.ToString() + " spectra have been successfully acquired. Total time to acquire spectra is " + endTime.Subtract(startTime).TotalSeconds.ToString("0.00") + " seconds. This works out to " + (endTime.Subtract(startTime).TotalMilliseconds / numberOfOperations).ToString("0.0") + " ms per spectrum or " + (numberOfOperations / endTime.Subtract(startTime).TotalSeconds).ToString("0.0") + " spectra per second.")
 
             Catch ae As FIRemote.AcquisitionException
                 'Show a dialog when there's a problem acquiring data:
@@ -924,7 +924,7 @@ Partial Public Class FormFIRemote
 
                 ' For example, 20 measurements in 4 s show 4.00 seconds, 200.0 ms per measurement
                 ' and 5.0 measurements per second.
-                MessageBox.Show(numberOfOperations.ToString() + " measurements have been successfully performed. Total time to perform measurements is " + endTime.Subtract(startTime).TotalSeconds.ToString("0.00") + " seconds. This works out to " + (CDbl(endTime.Subtract(startTime).TotalMilliseconds) / numberOfOperations).ToString("0.0") + " ms per measurement or " + (CDbl(numberOfOperations) / CDbl(endTime.Subtract(startTime).TotalSeconds)).ToString("0.0") + " measurements per second.")
+                MessageBox.Show(numberOfOperations.ToString() + " measurements have been successfully performed. Total time to perform measurements is " + endTime.Subtract(startTime).TotalSeconds.ToString("0.00") + " seconds. This works out to " + (endTime.Subtract(startTime).TotalMilliseconds / numberOfOperations).ToString("0.0") + " ms per measurement or " + (numberOfOperations / endTime.Subtract(startTime).TotalSeconds).ToString("0.0") + " measurements per second.")
 
 
             Catch ae As FIRemote.AcquisitionException

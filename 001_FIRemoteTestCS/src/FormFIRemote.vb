@@ -419,7 +419,7 @@ Partial Public Class FormFIRemote
         Dim resultMessage As String = Nothing
         Dim measTypeString As String = Nothing
         Dim measTypeStringT As String = "" ' empty as default so that the later function calls will work
-        Dim usingPerSegmentRecipe As Boolean
+        Dim hasSpectrumT As Boolean
         Try
             ' The Finally block restores the default cursor on every path, including after an
             ' exception.
@@ -437,10 +437,10 @@ Partial Public Class FormFIRemote
             ' A second spectrum is reported only when measT is not Nothing after the call. The
             ' multi-channel branch never assigns measT, so that path always reports a single
             ' spectrum.
-            usingPerSegmentRecipe = (measT IsNot Nothing)
+            hasSpectrumT = (measT IsNot Nothing)
             If (isReflectance) Then
                 measTypeString = "Reflectance"
-                If (usingPerSegmentRecipe) Then
+                If (hasSpectrumT) Then
                     measTypeStringT = "Transmittance"
                 End If
             Else
@@ -454,7 +454,7 @@ Partial Public Class FormFIRemote
                 "Wavelength=" & wavelen(specValueIndex).ToString & " nm, " & measTypeString & "=" & _
                 (meas(specValueIndex) * 100).ToString("0.00") & "%"
 
-            If (usingPerSegmentRecipe) Then
+            If (hasSpectrumT) Then
                 specValueIndex = CInt(Math.Truncate(wavelenT.GetUpperBound(0) / 2))
                 resultMessage = resultMessage & System.Environment.NewLine & _
                     measTypeStringT & " spectrum successfully acquired. Center data point is " & _
