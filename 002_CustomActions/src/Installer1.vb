@@ -89,7 +89,7 @@ Imports System.Runtime.InteropServices
     Const mkTargetCalPatternsFolderName As String = "CalPatterns\"
     Const mkTargetStageDataName As String = "StageData\"
     Dim mNetFx20Sp1UpdateOnVista As Boolean
-    Dim mkFMDriverInstallProccessName As String = "DPinst"
+    Dim mkFMDriverInstallProcessName As String = "DPinst"
 
     Private Const SHCNE_ASSOCCHANGED As Integer = 134217728 ' &H8000000
     Private Const SHCNF_IDLIST As Integer = &H0
@@ -126,7 +126,7 @@ Imports System.Runtime.InteropServices
         Dim theSearchBaselineFiles As IO.DirectoryInfo
         Dim theBaselineFiles0() As IO.FileInfo
         Dim theSearchPartialFilename0 As String
-        Dim theU2So As UtilBaselineFile
+        Dim theUtilBaselineFile As UtilBaselineFile
         Dim theBaselineFile0 As IO.FileInfo
         Dim indxI As Integer
         Dim theBaselineFile1 As IO.FileInfo
@@ -137,7 +137,7 @@ Imports System.Runtime.InteropServices
         Dim aSerialNumber As String
         Dim isSerialNumberFound As Boolean
         Dim theCustomClientDir As String
-        Dim theFMDriverPackageInstallFile As String
+        Dim theCustomClientExeName As String
         Dim onePossibleProgress As System.Diagnostics.Process
 
         Try
@@ -151,7 +151,7 @@ Imports System.Runtime.InteropServices
             theSetupFolder = IO.Path.GetDirectoryName(theCommonFilesDirectory.Substring(0, theCommonFilesDirectory.Length - 1)) + "\"
 
             ' Enable the exception log to be created before trying anything else to avoid a problem with the files copied not being correct
-            theInstallExceptionFilenameAndPath = theCommonFilesDirectory + "logs\" + mkInstallExceptionFile + "_" + My.Application.Info.Version.ToString + ".txt"
+            theInstallExceptionFilenameAndPath = theCommonFilesDirectory + mkLogsFolder + mkInstallExceptionFile + "_" + My.Application.Info.Version.ToString + ".txt"
             If IO.File.Exists(theInstallExceptionFilenameAndPath) = True Then
                 My.Computer.FileSystem.RenameFile(theInstallExceptionFilenameAndPath, GetInstallExceptionFileName(theInstallExceptionFilenameAndPath))
             End If
@@ -293,10 +293,10 @@ Imports System.Runtime.InteropServices
 
                         ' Gets the device id from the source location
 
-                        theU2So = New UtilBaselineFile(theBaselineFileType)
+                        theUtilBaselineFile = New UtilBaselineFile(theBaselineFileType)
 
                         For Each theBaselineFile0 In theBaselineFiles0
-                            deviceGuidSerialNumber = New BaselineDeviceIDData(theU2So.GetSerialNumberFromFilename(theBaselineFile0.Name))
+                            deviceGuidSerialNumber = New BaselineDeviceIDData(theUtilBaselineFile.GetSerialNumberFromFilename(theBaselineFile0.Name))
                             If Not deviceGuidSerialNumberList.Contains(deviceGuidSerialNumber) Then
                                 deviceGuidSerialNumberList.Add(deviceGuidSerialNumber)
                             End If
@@ -311,7 +311,7 @@ Imports System.Runtime.InteropServices
                             theBaselineFiles0 = theSearchBaselineFiles.GetFiles(theSearchPartialFilename0)
 
                             For Each theBaselineFile1 In theBaselineFiles0
-                                If theU2So(theBaselineFile1.Name) Then
+                                If theUtilBaselineFile(theBaselineFile1.Name) Then
                                     theSerialNumber = ""
                                     isNewSerialNumber = True
                                 Else
@@ -321,7 +321,7 @@ Imports System.Runtime.InteropServices
                                 End If
 
                                 sourceBaselineFiles = Nothing
-                                theU2So.GetMoreValidBaselineFiles(deviceGuidSerialNumberList(indxI).DeviceGuid, theSerialNumber, theDeviceGuidDir2Check, isNewSerialNumber, sourceBaselineFiles)
+                                theUtilBaselineFile.GetMoreValidBaselineFiles(deviceGuidSerialNumberList(indxI).DeviceGuid, theSerialNumber, theDeviceGuidDir2Check, isNewSerialNumber, sourceBaselineFiles)
 
                                 ' Copy the baseline files only if there are more files 
                                 'than the baseline files in the destination StdCu2r folder
@@ -348,12 +348,12 @@ Imports System.Runtime.InteropServices
 
                             aSerialNumber = theSerialNumberList(indxJ)
 
-                            theU2So.AddValidBaselineFiles(aSerialNumber, theDeviceGuidDir2Check, theIsNewCollectionList(indxJ), deviceGuidSerialNumberList, sourceFiles)
+                            theUtilBaselineFile.AddValidBaselineFiles(aSerialNumber, theDeviceGuidDir2Check, theIsNewCollectionList(indxJ), deviceGuidSerialNumberList, sourceFiles)
 
-                            theU2So.AddValidBaselineFiles(aSerialNumber, theTargetBaselineFolder, theIsNewCollectionList(indxJ), deviceGuidSerialNumberList, targetFiles)
+                            theUtilBaselineFile.AddValidBaselineFiles(aSerialNumber, theTargetBaselineFolder, theIsNewCollectionList(indxJ), deviceGuidSerialNumberList, targetFiles)
 
                             If OKToCopyFiles(sourceFiles, targetFiles) Then
-                                theU2So.DeleteAndCopyBaselineFiles(sourceFiles, theTargetBaselineFolder)
+                                theUtilBaselineFile.DeleteAndCopyBaselineFiles(sourceFiles, theTargetBaselineFolder)
                             End If
                         Next
                     Next
@@ -390,12 +390,12 @@ Imports System.Runtime.InteropServices
             theSpecDataDirectories = My.Computer.FileSystem.GetDirectories(theSetupDirectory)
             For Each theCustomClientDir In theSpecDataDirectories
                 If theCustomClientDir.Contains(mkCustomClientDirFragment) Then
-                    For Each theFMDriverPackageInstallFile In GetExeNames(theCustomClientDir)
-                        If theFMDriverPackageInstallFile.ToLower <> "FIRemoteTest.exe".ToLower AndAlso
-                            theFMDriverPackageInstallFile.ToLower <> "FIRemoteTestCpp.exe".ToLower AndAlso
-                            theFMDriverPackageInstallFile.ToLower <> "FIRemoteTestCS.exe".ToLower AndAlso
-                            theFMDriverPackageInstallFile.ToLower <> "FIRemotePureCpp.exe".ToLower Then
-                            CreateShortCut(theTargetDirectory, theFMDriverPackageInstallFile, theAllUsersInstallFlag)
+                    For Each theCustomClientExeName In GetExeNames(theCustomClientDir)
+                        If theCustomClientExeName.ToLower <> "FIRemoteTest.exe".ToLower AndAlso
+                            theCustomClientExeName.ToLower <> "FIRemoteTestCpp.exe".ToLower AndAlso
+                            theCustomClientExeName.ToLower <> "FIRemoteTestCS.exe".ToLower AndAlso
+                            theCustomClientExeName.ToLower <> "FIRemotePureCpp.exe".ToLower Then
+                            CreateShortCut(theTargetDirectory, theCustomClientExeName, theAllUsersInstallFlag)
                         End If
                     Next
                 End If
@@ -411,7 +411,7 @@ Imports System.Runtime.InteropServices
             End If
 
             ' make sure that the fm driver's UI finished then close the .Net progress bar
-            While IsProcessRunning(mkFMDriverInstallProccessName)
+            While IsProcessRunning(mkFMDriverInstallProcessName)
                 System.Threading.Thread.Sleep(1000)
             End While
 
@@ -439,7 +439,7 @@ Imports System.Runtime.InteropServices
         ByVal specialFolderNameFragment As String, ByVal baseTargetDir As String)
         Dim targetDir As String = IO.Path.Combine(baseTargetDir, sourceDir.Substring(baseSourceDir.Length))
         Dim newTargetFile As Boolean
-        Dim searchSourceTheDirList As ObjectModel.ReadOnlyCollection(Of String)
+        Dim searchSourceDirList As ObjectModel.ReadOnlyCollection(Of String)
         Dim specialFolderDirectoryInfo As IO.DirectoryInfo
         Dim theSubSourceDir As String
         Dim targetDirExists As Boolean
@@ -449,17 +449,17 @@ Imports System.Runtime.InteropServices
         If specialFolderNameFragment = "*.*" Then
             aList = New ObjectModel.Collection(Of String)()
             aList.Add(sourceDir)
-            searchSourceTheDirList = New ObjectModel.ReadOnlyCollection(Of String)(aList)
+            searchSourceDirList = New ObjectModel.ReadOnlyCollection(Of String)(aList)
         Else
-            searchSourceTheDirList = My.Computer.FileSystem.GetDirectories(sourceDir)
+            searchSourceDirList = My.Computer.FileSystem.GetDirectories(sourceDir)
         End If
 
-        Dim oneSourceTheDirectory As String
+        Dim oneSourceDirectory As String
         Dim subDirectoryInfo As IO.DirectoryInfo
         Dim fileInfo As IO.FileInfo
 
-        For Each oneSourceTheDirectory In searchSourceTheDirList
-            If (oneSourceTheDirectory.ToLower.Contains(specialFolderNameFragment.ToLower)) OrElse (specialFolderNameFragment = "*.*") Then
+        For Each oneSourceDirectory In searchSourceDirList
+            If (oneSourceDirectory.ToLower.Contains(specialFolderNameFragment.ToLower)) OrElse (specialFolderNameFragment = "*.*") Then
 
                 If (Not targetDirExists) Then
                     If (Not My.Computer.FileSystem.DirectoryExists(targetDir)) Then
@@ -469,13 +469,13 @@ Imports System.Runtime.InteropServices
                 End If
 
                 ' Now handle all subfolders.
-                specialFolderDirectoryInfo = New IO.DirectoryInfo(oneSourceTheDirectory)
+                specialFolderDirectoryInfo = New IO.DirectoryInfo(oneSourceDirectory)
 
                 For Each subDirectoryInfo In specialFolderDirectoryInfo.GetDirectories()
                     If specialFolderNameFragment = "*.*" Then
                         theSubSourceDir = baseSourceDir
                     Else
-                        theSubSourceDir = oneSourceTheDirectory
+                        theSubSourceDir = oneSourceDirectory
                         If Not theSubSourceDir.EndsWith("\") Then
                             theSubSourceDir += "\"
                         End If
@@ -590,13 +590,13 @@ Imports System.Runtime.InteropServices
             retCode = Nothing
 
             'Determine users privilege
-            Dim administrators As New Security.Principal.SecurityIdentifier("S-1-5-32-545")
-            userName = administrators.Translate(GetType(Security.Principal.NTAccount)).ToString()
+            Dim usersGroup As New Security.Principal.SecurityIdentifier("S-1-5-32-545")
+            userName = usersGroup.Translate(GetType(Security.Principal.NTAccount)).ToString()
 
             If ver.Major = 5 AndAlso ver.Minor = 1 Then ' Windows XP
                 ' Set C:\Common files child folder Users:Change
                 retCode = winShell.run("cacls " + fullCommonDirPath + " /E /T /C /G " + userName + ":C", 2, True)
-            ElseIf ver.Major = 6 Then ' Windows 7 or Vista
+            ElseIf ver.Major = mkVistaVersion Then ' Windows 7 or Vista
                 ' Set C:\Common files child folder Users:Modify
                 retCode = winShell.run("icacls " + fullCommonDirPath + " /grant " + userName + ":(OI)(CI)(M) /T /C /L /Q", 2, True)
             End If
@@ -610,7 +610,7 @@ Imports System.Runtime.InteropServices
                     If CInt(retCode) Then
                         Throw New Exception("Unable to set security permissions")
                     End If
-                ElseIf ver.Major = 6 Then  ' Windows 7 or Vista
+                ElseIf ver.Major = mkVistaVersion Then  ' Windows 7 or Vista
                     retCode = winShell.run("icacls " + fullCommonDirPath + " /grant " + usersGroupName + ":(OI)(CI)(M) /T /C /L /Q", 2, True)
                     If CInt(retCode) Then
                         Throw New Exception("Unable to set security permissions")
@@ -973,12 +973,12 @@ Imports System.Runtime.InteropServices
 
     Private Function OKToCopyFiles(ByVal sfiles As ObjectModel.Collection(Of IO.FileInfo),
         ByVal tfiles As ObjectModel.Collection(Of IO.FileInfo)) As Boolean
-        Dim oldestFileTime, latestFilePriorTime As Date
+        Dim latestSourceFileTime, latestFilePriorTime As Date
         Dim sfile, tfile As IO.FileInfo
 
         For Each sfile In sfiles
-            If oldestFileTime.CompareTo(sfile.LastWriteTime) < 0 Then
-                oldestFileTime = sfile.LastWriteTime
+            If latestSourceFileTime.CompareTo(sfile.LastWriteTime) < 0 Then
+                latestSourceFileTime = sfile.LastWriteTime
             End If
         Next
 
@@ -988,8 +988,8 @@ Imports System.Runtime.InteropServices
             End If
         Next tfile
 
-        If UtilFile.FileModDatesDiffer(oldestFileTime, latestFilePriorTime) AndAlso _
-        oldestFileTime > latestFilePriorTime Then
+        If UtilFile.FileModDatesDiffer(latestSourceFileTime, latestFilePriorTime) AndAlso _
+        latestSourceFileTime > latestFilePriorTime Then
             Return True
         End If
         Return False
@@ -1064,31 +1064,31 @@ Imports System.Runtime.InteropServices
     End Sub
 
     Private Function GetInstallExceptionFileName(ByVal debugFilenameAndPath As String) As String
-        Dim baseDirName, directory, filename, extension As String
+        Dim candidateFilenameAndPath, directory, filename, extension As String
         Dim count As Integer = 1
 
         directory = IO.Path.GetDirectoryName(debugFilenameAndPath)
         filename = IO.Path.GetFileNameWithoutExtension(debugFilenameAndPath)
         extension = IO.Path.GetExtension(debugFilenameAndPath)
         Do
-            baseDirName = directory & "\" & filename & "-" & count.ToString & extension
-            If IO.File.Exists(baseDirName) Then
+            candidateFilenameAndPath = directory & "\" & filename & "-" & count.ToString & extension
+            If IO.File.Exists(candidateFilenameAndPath) Then
                 count += 1
             Else
-                Return IO.Path.GetFileName(baseDirName)
+                Return IO.Path.GetFileName(candidateFilenameAndPath)
             End If
         Loop
     End Function
 
     Private Sub LogException(ByVal theException As System.Exception, ByVal debugFilenameAndPath As String)
         ' Create log of exceptions in case we need to backtrace problems
-        Dim theDirName0 As String = IO.Path.GetDirectoryName(debugFilenameAndPath)
-        If Not IO.Directory.Exists(theDirName0) Then
-            IO.Directory.CreateDirectory(theDirName0)
+        Dim theDirName As String = IO.Path.GetDirectoryName(debugFilenameAndPath)
+        If Not IO.Directory.Exists(theDirName) Then
+            IO.Directory.CreateDirectory(theDirName)
         End If
-        Dim theStreamWriter0 As New IO.StreamWriter(debugFilenameAndPath, True, System.Text.Encoding.ASCII)
-        theStreamWriter0.WriteLine(theException.ToString)
-        theStreamWriter0.Close()
+        Dim theStreamWriter As New IO.StreamWriter(debugFilenameAndPath, True, System.Text.Encoding.ASCII)
+        theStreamWriter.WriteLine(theException.ToString)
+        theStreamWriter.Close()
     End Sub
 
     Private Function GetDpInstallPath(ByVal sourcePath As String, ByVal driverPkgStr As String) As String

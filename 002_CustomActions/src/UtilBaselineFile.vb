@@ -299,7 +299,7 @@ Friend Class UtilBaselineFile
     Public Sub GetPreservedSpecDataFiles(ByVal filePath As String, _
                                         ByRef preservedBaselineFiles As System.Collections.ObjectModel.Collection(Of System.IO.FileInfo))
         Dim currFileInfo As System.IO.FileInfo
-        Dim sarch As String
+        Dim searchPattern As String
         Dim currBaselineDirInfo As System.IO.DirectoryInfo
 
         If preservedBaselineFiles Is Nothing Then preservedBaselineFiles = New System.Collections.ObjectModel.Collection(Of System.IO.FileInfo)
@@ -309,9 +309,9 @@ Friend Class UtilBaselineFile
         ' as is.
         If Not IO.Directory.Exists(filePath) OrElse Not BaselineTypeIsPreservable() Then Return
 
-        sarch = FilePrefix + "*" + FileExt
+        searchPattern = FilePrefix + "*" + FileExt
         currBaselineDirInfo = New System.IO.DirectoryInfo(filePath)
-        For Each currFileInfo In currBaselineDirInfo.GetFiles(sarch)
+        For Each currFileInfo In currBaselineDirInfo.GetFiles(searchPattern)
             preservedBaselineFiles.Add(currFileInfo)
         Next
     End Sub
@@ -321,7 +321,7 @@ Friend Class UtilBaselineFile
 
         Dim searchPattern As String
         Dim currFileInfoArr() As System.IO.FileInfo
-        Dim nonDefaultFileInfoArr() As System.IO.FileInfo
+        Dim matchingFileInfoArr() As System.IO.FileInfo
         Dim currFileInfo As System.IO.FileInfo
         Dim currDefaultFileInfoI, idx, maxI As Integer
         Dim currBaselineDirInfo As System.IO.DirectoryInfo
@@ -351,12 +351,12 @@ Friend Class UtilBaselineFile
                 searchPattern = FilePrefix + aSystemGuid.ToString + "_*" + FileExt
                 currBaselineDirInfo = New System.IO.DirectoryInfo(filePath)
                 currFileInfoArr = currBaselineDirInfo.GetFiles(searchPattern)
-                ReDim nonDefaultFileInfoArr(currFileInfoArr.GetUpperBound(0))
+                ReDim matchingFileInfoArr(currFileInfoArr.GetUpperBound(0))
                 currDefaultFileInfoI = 0
                 For Each currFileInfo In currFileInfoArr
                     currFNSplit = currFileInfo.Name.Split("_")
                     If currFNSplit.Length = 3 Then
-                        nonDefaultFileInfoArr(currDefaultFileInfoI) = currFileInfo
+                        matchingFileInfoArr(currDefaultFileInfoI) = currFileInfo
                         currDefaultFileInfoI += 1
                     End If
                 Next
@@ -366,8 +366,8 @@ Friend Class UtilBaselineFile
                 ' filtering is needed.
                 searchPattern = FilePrefix + aSystemGuid.ToString + "_" + baselineName + "_*" + FileExt
                 currBaselineDirInfo = New System.IO.DirectoryInfo(filePath)
-                nonDefaultFileInfoArr = currBaselineDirInfo.GetFiles(searchPattern)
-                maxI = nonDefaultFileInfoArr.Length
+                matchingFileInfoArr = currBaselineDirInfo.GetFiles(searchPattern)
+                maxI = matchingFileInfoArr.Length
             End If
 
             idx = 0
@@ -377,7 +377,7 @@ Friend Class UtilBaselineFile
                 foundFile = False
                 For currDefaultFileInfoI = 0 To maxI - 1
                     ' Check if currFile is the data product with the index we are looking for
-                    currFileInfo = nonDefaultFileInfoArr(currDefaultFileInfoI)
+                    currFileInfo = matchingFileInfoArr(currDefaultFileInfoI)
                     If BaselineFileHasIdx(currFileInfo.Name, idx) Then
                         baselineFiles.Add(currFileInfo)
                         foundFile = True
@@ -414,7 +414,6 @@ Friend Class UtilBaselineFile
         Dim serialNumberLen As Int32
         Dim theBaselineFileNameAfterPrefix As String
         Dim theUnderscoreStr As String
-        Dim theSerialNumber As String = String.Empty
 
         ' The serial runs from after the first "_" to the next "_", or to "." for types whose
         ' names have no baseline or index; e.g. "Con_SN.fmcdf" gives "SN". If that delimiter
@@ -428,9 +427,7 @@ Friend Class UtilBaselineFile
             theUnderscoreStr = "_"
         End If
         serialNumberLen = theBaselineFileNameAfterPrefix.IndexOf(theUnderscoreStr)
-        theSerialNumber = theBaselineFileNameAfterPrefix.Substring(0, serialNumberLen)
-
-        Return theSerialNumber
+        Return theBaselineFileNameAfterPrefix.Substring(0, serialNumberLen)
     End Function
     Private Function BaselineFileHasIdx(ByVal fileName As String, ByVal soughtIdx As Int32) As Boolean
         Dim filenameNoExt As String

@@ -517,11 +517,11 @@ Friend Class UtilFile
     ''' </summary>
     Shared Sub ReadObjectFromBinaryFile(ByVal fileReader As BinaryReader, ByVal fileReadFunc As ReadObjectDataFromBinaryFile,
                                         ByVal fileTypeName As String, ByVal maxValidFileVer As Integer)
-        Dim pointerToNextFileNegativeOffset As Long
+        Dim pointerToNextFile As Long
         Dim blockFileVer As Integer
         Dim compatFileVer As Integer
 
-        pointerToNextFileNegativeOffset = fileReader.ReadInt64()
+        pointerToNextFile = fileReader.ReadInt64()
         blockFileVer = fileReader.ReadInt32()
         compatFileVer = fileReader.ReadInt32()
         ' Only the compatibility version decides whether the block can be read. The block
@@ -538,7 +538,7 @@ Friend Class UtilFile
         ' The stored value is an absolute stream position, so this seek skips anything the
         ' callback did not read, such as fields from a newer but still compatible block
         ' version.
-        fileReader.BaseStream.Seek(pointerToNextFileNegativeOffset, SeekOrigin.Begin)
+        fileReader.BaseStream.Seek(pointerToNextFile, SeekOrigin.Begin)
     End Sub
 
     Delegate Sub WriteObjectDataToBinaryFile(ByVal fileWriter As BinaryWriter)
@@ -834,9 +834,9 @@ Friend Class UtilFile
     ''' </summary>
     Shared Function ValidFilename(ByVal theFilename As String) As Boolean
 
-        Dim invalidPathChars() As Char
-        invalidPathChars = Path.GetInvalidFileNameChars()
-        For Each invalidChar As Char In invalidPathChars
+        Dim invalidFileNameChars() As Char
+        invalidFileNameChars = Path.GetInvalidFileNameChars()
+        For Each invalidChar As Char In invalidFileNameChars
             If theFilename.Contains(invalidChar) Then
                 Return False
             End If

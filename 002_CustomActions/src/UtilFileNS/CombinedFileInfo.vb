@@ -14,7 +14,7 @@ Class CombinedFileInfo
     Public Const PackedFolderFilter As String = "FI Packed Folder (*.fibpf)|*.fibpf"
     Public Const ZipFolderFilter As String = "Zip folder (*.zip)|*.zip"
 
-    Public Enum ComplinedFileFormat
+    Public Enum CombinedFileFormat
         Fibpf
         Zip
     End Enum
@@ -67,9 +67,9 @@ Class CombinedFileInfo
     ''' relative to the target.
     ''' </summary>
     Public Shared Sub PackFolder(folderPath As String, packedFilename As String, omittedFilenames As String(), omittedFolders As String())
-        Dim CombFILIfoColl As New Collection(Of CombinedFileInfo)
-        AddFolderToCollection(folderPath, CombFILIfoColl, omittedFilenames, omittedFolders)
-        WriteIntoCombinedFile(packedFilename, CombFILIfoColl, folderPath)
+        Dim combFiInfoColl As New Collection(Of CombinedFileInfo)
+        AddFolderToCollection(folderPath, combFiInfoColl, omittedFilenames, omittedFolders)
+        WriteIntoCombinedFile(packedFilename, combFiInfoColl, folderPath)
     End Sub
 
     Public Shared Sub UnpackFolder(packedFilename As String, targetFolderName As String)
